@@ -9,10 +9,11 @@ Namespace C1.Win.Input
 
         Public Event SelectionChanged As EventHandler
 
-        Public ReadOnly Property Items As New C1CheckListItemCollection
+        Public ReadOnly Property Items As C1CheckListItemCollection
         Public Property TagWrap As Boolean
 
         Public Sub New()
+            Items = New C1CheckListItemCollection(Me)
             ContextMenuStrip = New ContextMenuStrip
             ContextMenuStrip.Items.Add(New ToolStripControlHost(list) With {.AutoSize = False})
         End Sub
@@ -36,8 +37,8 @@ Namespace C1.Win.Input
             For Each item In Items
                 list.Items.Add(item.Value, item.Selected)
             Next
-            ContextMenuStrip.Items(0).Size = New Size(Width, list.ItemHeight * Items.Count + 6)
             ContextMenuStrip.Show(Me, 0, Height)
+            ContextMenuStrip.Items(0).Size = New Size(Width, list.ItemHeight * Items.Count + 6)
         End Sub
 
         Private Sub List_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles list.ItemCheck
@@ -50,6 +51,18 @@ Namespace C1.Win.Input
 
     Public Class C1CheckListItemCollection
         Inherits List(Of C1CheckListItem)
+
+        Private ReadOnly owner As C1MultiSelect
+
+        Friend Sub New(owner As C1MultiSelect)
+            Me.owner = owner
+        End Sub
+
+        ''' <summary>Removes every item, so that nothing is shown as ticked.</summary>
+        Public Shadows Sub Clear()
+            MyBase.Clear()
+            owner.Text = ""
+        End Sub
 
         ''' <summary>Adds an unticked item that holds value.</summary>
         Public Overloads Sub Add(value As Object)
