@@ -194,7 +194,7 @@ Public Class Form1
                     ' A value counts as repeated as soon as one later row holds it, and Exit For
                     ' stops at that row. Values A, B, A give the list "A,".
                     If C1TrueDBGrid3(xi, filter) = C1TrueDBGrid3(j, filter) Then
-                        If Not sb.ToString.Contains(C1TrueDBGrid3(xi, filter).ToString) Then
+                        If Not ("," & sb.ToString).Contains("," & C1TrueDBGrid3(xi, filter).ToString & ",") Then
                             sb.Append(C1TrueDBGrid3(xi, filter) + ",")
                         End If
                         Exit For
@@ -205,15 +205,15 @@ Public Class Form1
             C1TrueDBGrid3.Columns(filter).FilterSeparator = ","c
             ' With the separator set to a comma, the column shows only rows whose value is one of
             ' the listed repeats. The trailing comma is cut off; when no value repeats, the
-            ' builder is empty and Remove throws.
-            C1TrueDBGrid3.Columns(filter).FilterText = sb.ToString.Remove(sb.Length - 1, 1)
+            ' filter text is empty and the column is not filtered.
+            C1TrueDBGrid3.Columns(filter).FilterText = sb.ToString.TrimEnd(","c)
             Dim Repeated As Boolean = True
             If RadioButton2.Checked = True Then
                 C1TrueDBGrid3.Columns("SN").FilterMultiSelect = True
                 C1TrueDBGrid3.Columns("SN").FilterSeparator = ","c
                 ' Limits SN to the values captured before filtering, then hides rows whose SN is
                 ' not shared with another nation.
-                C1TrueDBGrid3.Columns("SN").FilterText = myDupl.ToString.Remove(myDupl.Length - 1, 1)
+                C1TrueDBGrid3.Columns("SN").FilterText = myDupl.ToString.TrimEnd(","c)
                 For mi = 0 To C1TrueDBGrid3.Splits(0).Rows.Count - 1
                     Repeated = False
                     For j = 0 To C1TrueDBGrid3.Splits(0).Rows.Count - 1
@@ -253,12 +253,12 @@ Public Class Form1
 
         Dim Repeated As Boolean = True
         ' Visibility is set by row position, so it is recomputed against the new order after each
-        ' sort. This handler always applies the two-nation rule, whichever search mode is checked.
+        ' sort, by the rule of the search mode that is checked, as the Filter button does.
         For i = 0 To C1TrueDBGrid3.Splits(0).Rows.Count - 1
             Repeated = False
             For j = 0 To C1TrueDBGrid3.Splits(0).Rows.Count - 1
                 If i <> j Then
-                    If C1TrueDBGrid3.Columns("SN").CellValue(i) = C1TrueDBGrid3.Columns("SN").CellValue(j) AndAlso C1TrueDBGrid3.Columns("COUNTRY").CellValue(i) <> C1TrueDBGrid3.Columns("COUNTRY").CellValue(j) Then
+                    If C1TrueDBGrid3.Columns("SN").CellValue(i) = C1TrueDBGrid3.Columns("SN").CellValue(j) AndAlso (RadioButton1.Checked OrElse C1TrueDBGrid3.Columns("COUNTRY").CellValue(i) <> C1TrueDBGrid3.Columns("COUNTRY").CellValue(j)) Then
                         Repeated = True
                         Exit For
                     End If
@@ -304,8 +304,8 @@ Public Class Form1
             End If
             ' Each term ends in " OR", so the last three characters are cut off: "[COUNTRY]='FR'
             ' OR" becomes "[COUNTRY]='FR'". With nothing selected in either grid the string stays
-            ' empty and Remove throws, so at least one chapter or nation must be selected.
-            mysql = mysql.Remove(mysql.Length - 3, 3)
+            ' empty and every record is shown.
+            If mysql <> "" Then mysql = mysql.Remove(mysql.Length - 3, 3)
             Console.WriteLine(mysql)
             ' The file is read again into the cleared DataSet, so each search filters the file's
             ' current rows rather than the startup copy.
@@ -326,6 +326,10 @@ Public Class Form1
                     Dim valCountry As String = C1TrueDBGrid2.Columns("COUNTRY").CellText(C1TrueDBGrid2.SelectedRows(i))
                     mysql = mysql & "[" & C1TrueDBGrid3.Columns("COUNTRY").Caption & "]='" & valCountry.Replace("'", "''") & "' OR"
                 Next
+            ElseIf C1TrueDBGrid2.SelectedRows.Count = 0 Then
+                For i As Integer = 0 To C1TrueDBGrid1.SelectedRows.Count - 1
+                    mysql = mysql & "[" & C1TrueDBGrid3.Columns("SN").Caption & "] LIKE'" & C1TrueDBGrid1.Columns("CHPT").CellText(C1TrueDBGrid1.SelectedRows(i)).Replace("'", "''") & "%' OR"
+                Next
             Else
                 For i As Integer = 0 To C1TrueDBGrid2.SelectedRows.Count - 1
                     For k As Integer = 0 To C1TrueDBGrid1.SelectedRows.Count - 1
@@ -338,9 +342,8 @@ Public Class Form1
             End If
 
 
-            ' In this mode a nation must be selected. With none, both loops run zero times, the
-            ' string stays empty and Remove throws, even when chapters are selected.
-            mysql = mysql.Remove(mysql.Length - 3, 3)
+            ' With nothing selected the string stays empty and every record is matched.
+            If mysql <> "" Then mysql = mysql.Remove(mysql.Length - 3, 3)
             Console.WriteLine(mysql)
             fsLinkdata = New FileStream(Application.StartupPath & "\aop5d.xml", FileMode.Open)
             dtsetLinkdata.Clear()
@@ -370,6 +373,7 @@ Public Class Form1
         End If
         ' Offers every output column name to the multiselect. The selection handler and the Filter
         ' button use these names as column keys.
+        C1MultiSelect1.Items.Clear()
         For i = 0 To C1TrueDBGrid3.Splits(0).DisplayColumns.Count - 1
             C1MultiSelect1.Items.Add(C1TrueDBGrid3.Splits(0).DisplayColumns(i).Name)
         Next i

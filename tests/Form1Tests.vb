@@ -83,6 +83,7 @@ Public Class Form1Tests
     Public Sub AllAvailableSearchFiltersByNationsChaptersOrBoth()
         Using form As New Form1
             form.Show()
+            Assert.Equal(9, Search(form, True, {}, {}).Length)
             Assert.Equal({"0101 France", "0102 France", "0102 France", "8401 France"}, Search(form, True, {}, {1}))
             ClickRow(form.C1TrueDBGrid2, 1)
             Assert.Equal({"8401 France", "8401 Japan"}, Search(form, True, {2}, {}))
@@ -94,10 +95,13 @@ Public Class Form1Tests
     Public Sub MatchingSearchKeepsSnsUnderTwoNationsAndOffersTheFields()
         Using form As New Form1
             form.Show()
+            Assert.Equal({"0101 France", "0101 Germany", "0201 Germany", "0201 Cote d'Ivoire", "8401 France", "8401 Japan"}, Search(form, False, {}, {}))
+            Assert.Equal({"8401 France", "8401 Japan"}, Search(form, False, {2}, {}))
+            ClickRow(form.C1TrueDBGrid1, 2)
             Assert.Equal({"0101 France", "0101 Germany"}, Search(form, False, {}, {1, 2}))
             Assert.Equal(6, form.C1TrueDBGrid3.RowCount)
             Assert.Equal({"0201 Germany", "0201 Cote d'Ivoire"}, Search(form, False, {1}, {0}))
-            Assert.Equal({"SN", "COUNTRY", "UNIT", "VALUE"}, form.C1MultiSelect1.Items.Take(4).Select(Function(i) i.Value))
+            Assert.Equal({"SN", "COUNTRY", "UNIT", "VALUE"}, form.C1MultiSelect1.Items.Select(Function(i) i.Value))
         End Using
     End Sub
 
@@ -122,7 +126,10 @@ Public Class Form1Tests
             form.Button2.PerformClick()
             Assert.Equal({"0101 France", "0101 Germany"}, Shown(form))
             Assert.Equal("6", form.TextBox1.Text)
-
+            Search(form, False, {0}, {0, 1, 2, 3})
+            Tick(form, "UNIT")
+            form.Button2.PerformClick()
+            Assert.Equal("0", form.TextBox1.Text)
         End Using
         Using form As New Form1
             form.Show()
@@ -131,17 +138,27 @@ Public Class Form1Tests
             form.Button2.PerformClick()
             Assert.Equal({"0102 France", "0102 France"}, Shown(form))
             Assert.Equal("3", form.TextBox1.Text)
+            Tick(form, "COUNTRY", "VALUE")
+            form.Button2.PerformClick()
+            Assert.Equal({"0102 France", "0102 France"}, Shown(form))
+            Search(form, True, {1, 2}, {})
+            Tick(form, "UNIT")
+            form.Button2.PerformClick()
+            Assert.Equal({"0101 France", "0101 Germany", "0102 France", "0102 France", "8401 France", "8401 Japan"}, Shown(form))
         End Using
     End Sub
 
     <Fact>
-    Public Sub SortReordersAndAppliesTheTwoNationRule()
+    Public Sub SortReordersAndReappliesTheModesSnRule()
         Using form As New Form1
             form.Show()
             Search(form, True, {0, 1}, {})
             ClickHeader(form.C1TrueDBGrid3, 1)
             Assert.Equal("Cote d'Ivoire", form.C1TrueDBGrid3(0, "COUNTRY"))
-            Assert.Equal({"0201 Cote d'Ivoire", "0101 France", "0101 Germany", "0201 Germany"}, Shown(form))
+            Assert.Equal({"0201 Cote d'Ivoire", "0101 France", "0102 France", "0102 France", "0101 Germany", "0201 Germany"}, Shown(form))
+            Search(form, False, {}, {1, 2})
+            ClickHeader(form.C1TrueDBGrid3, 1)
+            Assert.Equal({"0101 France", "0101 Germany"}, Shown(form))
         End Using
     End Sub
 
