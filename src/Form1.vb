@@ -12,7 +12,7 @@ Public Class Form1
     Public dtsetLinkdata As DataSet = New DataSet
     Public fsLinkF As FileStream
     Public dtsetLinkF As DataSet = New DataSet
-    Public yx As String
+    Public highlightFields As String
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Each XML file must sit in the startup folder, because FileMode.Open throws if it is
         ' missing. Only the first table of each file is bound.
@@ -249,7 +249,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub C1TrueDB_AfterSort(sender As Object, e As C1.Win.C1TrueDBGrid.FilterEventArgs) Handles C1TrueDBGrid3.AfterSort
+    Private Sub C1TrueDBGrid3_AfterSort(sender As Object, e As C1.Win.C1TrueDBGrid.FilterEventArgs) Handles C1TrueDBGrid3.AfterSort
 
         Dim Repeated As Boolean = True
         ' Visibility is set by row position, so it is recomputed against the new order after each
@@ -381,20 +381,20 @@ Public Class Form1
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        yx = ""
+        highlightFields = ""
         Dim Count As Integer
         For Each item In DBGrid1.SelectedRows
 
             If Count > 0 Then
                 ' Builds the chosen field names as a quoted list such as 'SN','COUNTRY'.
                 ' FetchRowStyle trims the quotes off again.
-                yx &= ",'" & DBGrid1.Columns(0).CellText(item) & "'"
+                highlightFields &= ",'" & DBGrid1.Columns(0).CellText(item) & "'"
             Else
-                yx = "'" & DBGrid1.Columns(0).CellText(item) & "'"
+                highlightFields = "'" & DBGrid1.Columns(0).CellText(item) & "'"
             End If
             Count += 1
-            If yx.StartsWith(",") Then
-                yx = yx.Substring(1, yx.Length - 1)
+            If highlightFields.StartsWith(",") Then
+                highlightFields = highlightFields.Substring(1, highlightFields.Length - 1)
             End If
         Next
         C1TrueDBGrid3.Refresh()
@@ -406,30 +406,30 @@ Public Class Form1
 
     Private Sub C1TrueDBGrid3_FetchRowStyle(sender As Object, e As C1.Win.C1TrueDBGrid.FetchRowStyleEventArgs) Handles C1TrueDBGrid3.FetchRowStyle
         Try
-            Dim myStr As String = yx
+            Dim myStr As String = highlightFields
 
-            ' Before Button3 runs, yx is Nothing and Count throws. The empty Catch swallows this
-            ' and any unknown field name, so rows keep their default style.
+            ' Before Button3 runs, highlightFields is Nothing and Count throws. The empty Catch
+            ' swallows this and any unknown field name, so rows keep their default style.
             If (myStr.Count > 0) Then
                 Dim Rows As List(Of C1.Win.C1TrueDBGrid.BaseGrid.ViewRow) = C1TrueDBGrid3.FocusedSplit.Rows.OfType(Of C1.Win.C1TrueDBGrid.BaseGrid.ViewRow).ToList
                 Dim Repeated As Boolean = False
-                Dim Val11 As String = ""
+                Dim rowKey As String = ""
                 ' The key is the row's values for the chosen fields joined without a separator, so
                 ' SN A1 and COUNTRY FR give "A1FR".
                 For Each item In myStr.Split(","c)
-                    Val11 += C1TrueDBGrid3(e.Row, item.Trim("'"c)).ToString
+                    rowKey += C1TrueDBGrid3(e.Row, item.Trim("'"c)).ToString
                 Next
                 ' Each painted row is compared with every row of the focused split.
                 For row = 0 To Rows.Count - 1
-                    Dim Val1 As String = ""
+                    Dim otherKey As String = ""
                     For Each item In myStr.Split(","c)
-                        Val1 += C1TrueDBGrid3(row, item.Trim("'"c)).ToString
+                        otherKey += C1TrueDBGrid3(row, item.Trim("'"c)).ToString
                     Next
 
                     If Not Repeated Then
                         If e.Row = row Then
                         Else
-                            If Val11 = Val1 Then
+                            If rowKey = otherKey Then
                                 Repeated = True
                             End If
                         End If
