@@ -213,7 +213,7 @@ Public Class Form1
                 C1TrueDBGrid3.Columns("SN").FilterSeparator = ","c
                 ' Limits SN to the values captured before filtering, then hides rows whose SN is
                 ' not shared with another nation.
-                C1TrueDBGrid3.Columns("SN").FilterText = myDupl.ToString.TrimEnd(","c)
+                C1TrueDBGrid3.Columns("SN").FilterText = myDupl.TrimEnd(","c)
                 For mi = 0 To C1TrueDBGrid3.Splits(0).Rows.Count - 1
                     Repeated = False
                     For j = 0 To C1TrueDBGrid3.Splits(0).Rows.Count - 1
@@ -406,23 +406,20 @@ Public Class Form1
 
     Private Sub C1TrueDBGrid3_FetchRowStyle(sender As Object, e As C1.Win.C1TrueDBGrid.FetchRowStyleEventArgs) Handles C1TrueDBGrid3.FetchRowStyle
         Try
-            Dim myStr As String = highlightFields
-
             ' Before Button3 runs, highlightFields is Nothing and Count throws. The empty Catch
             ' swallows this and any unknown field name, so rows keep their default style.
-            If (myStr.Count > 0) Then
-                Dim Rows As List(Of C1.Win.C1TrueDBGrid.BaseGrid.ViewRow) = C1TrueDBGrid3.FocusedSplit.Rows.OfType(Of C1.Win.C1TrueDBGrid.BaseGrid.ViewRow).ToList
+            If (highlightFields.Count > 0) Then
                 Dim Repeated As Boolean = False
                 Dim rowKey As String = ""
                 ' The key is the row's values for the chosen fields joined without a separator, so
                 ' SN A1 and COUNTRY FR give "A1FR".
-                For Each item In myStr.Split(","c)
+                For Each item In highlightFields.Split(","c)
                     rowKey += C1TrueDBGrid3(e.Row, item.Trim("'"c)).ToString
                 Next
                 ' Each painted row is compared with every row of the focused split.
-                For row = 0 To Rows.Count - 1
+                For row = 0 To C1TrueDBGrid3.FocusedSplit.Rows.Count - 1
                     Dim otherKey As String = ""
-                    For Each item In myStr.Split(","c)
+                    For Each item In highlightFields.Split(","c)
                         otherKey += C1TrueDBGrid3(row, item.Trim("'"c)).ToString
                     Next
 
