@@ -114,7 +114,7 @@ Namespace C1.Win.C1TrueDBGrid
             grid.ClearSelection()
             ownSelection.Clear()
             restoring = False
-            Splits(0).Rows = grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) New BaseGrid.ViewRow(r)).ToList()
+            Splits(0).Rows = grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) New ViewRow(r)).ToList()
             SelectedRows.Clear()
             For Each r In picked.Where(Function(p) viewRows.Contains(p))
                 SelectedRows.Add(viewRows.IndexOf(r))
@@ -242,7 +242,7 @@ Namespace C1.Win.C1TrueDBGrid
 
     Public Class Split
         Public ReadOnly Property DisplayColumns As New List(Of C1DisplayColumn)
-        Public Property Rows As New List(Of BaseGrid.ViewRow)
+        Public Property Rows As New List(Of ViewRow)
     End Class
 
     ''' <summary>Selected rows or columns; the grid is drawn again when they change.</summary>
@@ -299,10 +299,6 @@ Namespace C1.Win.C1TrueDBGrid
         Public Property Row As Integer
         Public Property CellStyle As DataGridViewCellStyle
     End Class
-
-End Namespace
-
-Namespace C1.Win.C1TrueDBGrid.BaseGrid
 
     Public Class ViewRow
         Private ReadOnly row As DataGridViewRow
